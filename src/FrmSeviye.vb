@@ -134,7 +134,7 @@ Public Class FrmSeviye
                 Dim Dt As New DataTable
                 da.Fill(Dt)
                 For v As Integer = 0 To Dt.Rows.Count - 1
-                    txtSirket.Properties.Items.Add(Dt(v)(0).ToString.Trim)
+                    txtSirket.Properties.Items.Add(Dt.Rows(v)(0).ToString.Trim)
                 Next
                 If Baglan.State = ConnectionState.Open Then Baglan.Close()
             End If
