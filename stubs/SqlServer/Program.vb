@@ -2,7 +2,7 @@
 ' (one NAME.db per database in DATADIR, the others ATTACHed under their names).
 ' Usage: SqlServer PORT DATADIR [script.sql ...]   (scripts run only while DATADIR holds no database)
 Module Program
-    Dim DataDir As String
+    Public DataDir As String
     ReadOnly Coll As Byte() = {&H9, &H4, &HD0, &H0, &H34} ' SQL_Latin1_General_CP1_CI_AS
 
     Sub Main(args As String())
@@ -38,74 +38,23 @@ Module Program
 
     ' ---- one client connection: read TDS messages, answer each ----
     Sub Serve(o As Object)
-        Dim c = DirectCast(o, TcpClient), s As New Session, size = 4096
+        Dim c = DirectCast(o, TcpClient), s As New Session
         Try
-            Using ns = c.GetStream()
+            Dim ns = c.GetStream()
+            Do
+                Dim hdr(7) As Byte, data As New MemoryStream, typ = -1, status = 0
                 Do
-                    Dim hdr(7) As Byte, data As New MemoryStream, typ = -1, status = 0
-                    Do
-                        If Not ReadFull(ns, hdr) Then Return
-                        If typ < 0 Then typ = hdr(0) : status = hdr(1)
-                        Dim buf(hdr(2) * 256 + hdr(3) - 9) As Byte
-                        If Not ReadFull(ns, buf) Then Return
-                        data.Write(buf, 0, buf.Length)
-                    Loop Until (hdr(1) And 1) = 1
-                    Dim d = data.ToArray(), m As New MemoryStream, w As New BinaryWriter(m), newSize = size
-                    If (status And 8) <> 0 Then s.Cur = s.LoginDb ' RESETCONNECTION of a pooled connection
-                    Select Case typ
-                        Case 18 ' PRELOGIN: VERSION 15.0, ENCRYPTION = NOT_SUP
-                            w.Write(New Byte() {0, 0, 11, 0, 6, 1, 0, 17, 0, 1, &HFF, 15, 0, 7, &HD0, 0, 0, 2})
-                        Case 16 ' LOGIN7: any login; its database becomes the current one
-                            newSize = Math.Max(512, Math.Min(32767, BitConverter.ToInt32(d, 8)))
-                            Dim db = Encoding.Unicode.GetString(d, BitConverter.ToUInt16(d, 68), BitConverter.ToUInt16(d, 70) * 2)
-                            Dim f = If(db = "", "", DbFile(db))
-                            If f Is Nothing Then
-                                ErrTok(w, $"Cannot open database ""{db}"" requested by the login. The login failed.", 4060)
-                                Done(w, 2, 0, 0)
-                            Else
-                                s.LoginDb = Path.GetFileNameWithoutExtension(f) : s.Cur = s.LoginDb
-                                Env(w, 1, s.Cur, "master")
-                                Tok(w, &HE3, Sub(b) b.Write({7, 5, &H9, &H4, &HD0, &H0, &H34, 0}))
-                                Tok(w, &HAD, Sub(b)
-                                                 b.Write(CByte(1)) : b.Write(New Byte() {&H74, 0, 0, 4})
-                                                 BVar(b, "Microsoft SQL Server") : b.Write(New Byte() {15, 0, 7, &HD0})
-                                             End Sub)
-                                Env(w, 4, newSize.ToString(), size.ToString())
-                                Done(w, 0, 0, 0)
-                            End If
-                        Case 1 ' SQLBatch: ALL_HEADERS, then the text
-                            Dim h = BitConverter.ToInt32(d, 0)
-                            s.Run(Encoding.Unicode.GetString(d, h, d.Length - h), Nothing, w)
-                        Case 3 ' RPC: sp_executesql @stmt, @params, @p1...
-                            Dim p = BitConverter.ToInt32(d, 0), name = ""
-                            Dim nl = BitConverter.ToUInt16(d, p) : p += 2
-                            If nl = &HFFFF Then
-                                name = If(BitConverter.ToUInt16(d, p) = 10, "sp_executesql", "#" & BitConverter.ToUInt16(d, p)) : p += 2
-                            Else
-                                name = Encoding.Unicode.GetString(d, p, nl * 2) : p += nl * 2
-                            End If
-                            p += 2 ' option flags
-                            Dim vals As New List(Of KeyValuePair(Of String, Object))
-                            Try
-                                While p < d.Length
-                                    Dim pn = Encoding.Unicode.GetString(d, p + 1, d(p) * 2)
-                                    p += d(p) * 2 + 2 ' name, status flags
-                                    vals.Add(New KeyValuePair(Of String, Object)(pn, ReadValue(d, p)))
-                                End While
-                                If Not name.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) Then Throw New Exception($"Could not find stored procedure '{name}'.")
-                                s.Run(CStr(vals(0).Value), vals.Skip(2).ToList(), w)
-                            Catch ex As Exception
-                                ErrTok(w, ex.Message) : Done(w, 2, 0, 0)
-                            End Try
-                        Case 6 ' ATTENTION
-                            Done(w, &H20, 0, 0)
-                        Case Else
-                            Done(w, 0, 0, 0)
-                    End Select
-                    Send(ns, m.ToArray(), size)
-                    size = newSize
-                Loop
-            End Using
+                    If Not ReadFull(ns, hdr) Then Return
+                    If typ < 0 Then typ = hdr(0) : status = hdr(1)
+                    Dim buf(hdr(2) * 256 + hdr(3) - 9) As Byte
+                    If Not ReadFull(ns, buf) Then Return
+                    data.Write(buf, 0, buf.Length)
+                Loop Until (hdr(1) And 1) = 1
+                If (status And 8) <> 0 Then s.Cur = s.LoginDb ' RESETCONNECTION of a pooled connection
+                Dim m As New MemoryStream, size = s.Size
+                s.Answer(typ, data.ToArray(), New BinaryWriter(m))
+                Send(ns, m.ToArray(), size)
+            Loop
         Catch
         Finally
             s.Close() : c.Close()
@@ -148,33 +97,28 @@ Module Program
                     Case &H68 : Return CLng(d(st))
                     Case &H6D : Return If(n = 4, BitConverter.ToSingle(d, st), BitConverter.ToDouble(d, st))
                 End Select
-                Dim dt = If(n = 4, New DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(d, st)).AddMinutes(BitConverter.ToUInt16(d, st + 2)),
-                            New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(d, st)).AddMilliseconds(BitConverter.ToUInt32(d, st + 4) * 10 / 3))
+                Dim dt = New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(d, st)).AddMilliseconds(BitConverter.ToUInt32(d, st + 4) * 10 / 3)
                 Return dt.ToString(If(dt.TimeOfDay.Ticks = 0, "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss"))
             Case &HE7, &HEF, &HA7, &HAF, &H63, &H23 ' NVARCHAR, NCHAR, VARCHAR, CHAR, NTEXT, TEXT
-                Dim enc = If(t = &HE7 OrElse t = &HEF OrElse t = &H63, Encoding.Unicode, Encoding.Latin1)
-                Dim ms As New MemoryStream
+                Dim enc = If(t = &HA7 OrElse t = &HAF OrElse t = &H23, Encoding.Latin1, Encoding.Unicode), n As Long
                 If t = &H63 OrElse t = &H23 Then
-                    p += 9
-                    Dim n = BitConverter.ToInt32(d, p) : p += 4
+                    n = BitConverter.ToInt32(d, p + 9) : p += 13
+                ElseIf BitConverter.ToUInt16(d, p) <> &HFFFF Then
+                    n = BitConverter.ToUInt16(d, p + 7) : p += 9
+                    If n = &HFFFF Then n = -1
+                Else ' (max): PLP chunks
+                    n = BitConverter.ToInt64(d, p + 7) : p += 15
                     If n = -1 Then Return DBNull.Value
-                    ms.Write(d, p, n) : p += n
-                ElseIf BitConverter.ToUInt16(d, p) = &HFFFF Then ' (max): PLP chunks
-                    p += 7
-                    If BitConverter.ToInt64(d, p) = -1 Then p += 8 : Return DBNull.Value
-                    p += 8
-                    Do
-                        Dim n = BitConverter.ToInt32(d, p) : p += 4
-                        If n = 0 Then Exit Do
-                        ms.Write(d, p, n) : p += n
-                    Loop
-                Else
-                    p += 7
-                    Dim n = BitConverter.ToUInt16(d, p) : p += 2
-                    If n = &HFFFF Then Return DBNull.Value
-                    ms.Write(d, p, n) : p += n
+                    Dim ms As New MemoryStream, k = BitConverter.ToInt32(d, p)
+                    While k > 0
+                        ms.Write(d, p + 4, k) : p += 4 + k : k = BitConverter.ToInt32(d, p)
+                    End While
+                    p += 4
+                    Return enc.GetString(ms.ToArray())
                 End If
-                Return enc.GetString(ms.ToArray())
+                If n = -1 Then Return DBNull.Value
+                p += n
+                Return enc.GetString(d, p - n, n)
         End Select
         Throw New Exception($"Parameter type 0x{t:X2} is not supported.")
     End Function
@@ -280,116 +224,163 @@ Module Program
         Next
         Done(w, &H11, &HC1, rows.Count) ' DONE_MORE | DONE_COUNT, SELECT
     End Sub
-
-    ' ---- per-connection state: current database, one SQLite connection per database used ----
-    Class Session
-        Public LoginDb As String = "", Cur As String = ""
-        ReadOnly Conns As New Dictionary(Of String, SqliteConnection)(StringComparer.OrdinalIgnoreCase)
-        Shared ReadOnly CmdRx As New Regex("(?<=^|;)[ \t]*(?<c>USE|CREATE[ \t]+DATABASE)[ \t]+(?:\[(?<n>(?:[^\]]|\]\])*)\]|(?<n>\w+))[ \t]*;?",
-                                           RegexOptions.IgnoreCase Or RegexOptions.Multiline)
-        Shared ReadOnly Rx As New Regex("(?<st>(?m:^)[ \t]*(?=(?:INSERT|UPDATE|DELETE|CREATE|DROP|ALTER)\b))|(?<c>--[^\n]*)|(?<eq>=\s*'(?<d>-?\d+)')|(?:(?<!\w)N)?(?<s>'(?:[^']|'')*')|\[(?<b>(?:[^\]]|\]\])*)\](?<dd>\.\.)?|(?<w>\w+)\.\.|(?<nl>WITH\s*\(\s*NOLOCK\s*\))|\+",
-                                        RegexOptions.IgnoreCase)
-
-        ' Runs one batch, writes its tokens and the final DONE; returns the error message or Nothing.
-        Function Run(sql As String, pars As List(Of KeyValuePair(Of String, Object)), w As BinaryWriter) As String
-            Dim changes = -1L
-            Try
-                Dim pos = 0
-                For Each m As Match In CmdRx.Matches(sql)
-                    Exec(sql.Substring(pos, m.Index - pos), pars, w, changes)
-                    pos = m.Index + m.Length
-                    Dim n = m.Groups("n").Value.Replace("]]", "]"), f = DbFile(n)
-                    If m.Groups("c").Value.StartsWith("U", StringComparison.OrdinalIgnoreCase) Then
-                        If f Is Nothing Then Throw New Exception($"Database '{n}' does not exist. Make sure that the name is entered correctly.")
-                        Env(w, 1, Path.GetFileNameWithoutExtension(f), Cur)
-                        Cur = Path.GetFileNameWithoutExtension(f)
-                    Else
-                        If f IsNot Nothing Then Throw New Exception($"Database '{n}' already exists. Choose a different database name.")
-                        File.Create(Path.Combine(DataDir, n & ".db")).Dispose()
-                    End If
-                Next
-                Exec(sql.Substring(pos), pars, w, changes)
-                Done(w, If(changes >= 0, &H10, 0), &HC5, changes)
-                Return Nothing
-            Catch ex As Exception
-                ErrTok(w, ex.Message)
-                Done(w, If(changes >= 0, &H12, 2), 0, changes)
-                Return ex.Message
-            End Try
-        End Function
-
-        Sub Exec(sql As String, pars As List(Of KeyValuePair(Of String, Object)), w As BinaryWriter, ByRef changes As Long)
-            If sql.Trim() = "" Then Return
-            Using cmd = Conn().CreateCommand()
-                cmd.CommandText = Rx.Replace(sql, AddressOf Rewrite)
-                If pars IsNot Nothing Then
-                    For Each p In pars
-                        cmd.Parameters.AddWithValue(p.Key, p.Value)
-                    Next
-                End If
-                Using r = cmd.ExecuteReader()
-                    Do
-                        If r.FieldCount > 0 Then SendTable(r, w)
-                    Loop While r.NextResult()
-                    If r.RecordsAffected >= 0 Then changes = Math.Max(changes, 0) + r.RecordsAffected
-                End Using
-            End Using
-        End Sub
-
-        ' T-SQL -> SQLite, token by token (string literals and comments left alone)
-        Function Rewrite(m As Match) As String
-            If m.Groups("st").Success Then Return ";" & m.Value ' a new statement on its own line
-            If m.Groups("c").Success Then Return m.Value
-            If m.Groups("eq").Success Then Return "=" & m.Groups("d").Value
-            If m.Groups("s").Success Then Return m.Groups("s").Value
-            If m.Groups("nl").Success Then Return ""
-            If m.Groups("w").Success Then Return Schema(m.Groups("w").Value)
-            If m.Groups("b").Success Then
-                Dim n = m.Groups("b").Value.Replace("]]", "]")
-                Return If(m.Groups("dd").Success, Schema(n), """" & n.Replace("""", """""") & """")
-            End If
-            Return "||"
-        End Function
-
-        Function Schema(db As String) As String
-            Return If(db.Equals(Cur, StringComparison.OrdinalIgnoreCase), "main.", """" & db & """.")
-        End Function
-
-        ' The SQLite connection of the current database, with every other database attached.
-        Function Conn() As SqliteConnection
-            Dim c As SqliteConnection = Nothing
-            If Not Conns.TryGetValue(Cur, c) Then
-                c = New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = If(Cur = "", ":memory:", DbFile(Cur)), .Pooling = False}.ToString())
-                c.Open()
-                c.CreateFunction(Of Object, Object)("MONTH", Function(x) DatePart(x, False), True)
-                c.CreateFunction(Of Object, Object)("YEAR", Function(x) DatePart(x, True), True)
-                c.CreateFunction(Of Object, Object)("LEN", Function(x) If(Nul(x), Nothing, CObj(Str(x).TrimEnd(" "c).Length)), True)
-                c.CreateFunction(Of Object, Object)("UPPER", Function(x) If(Nul(x), Nothing, CObj(Str(x).ToUpperInvariant().Replace(ChrW(&H131), "I"c))), True)
-                Conns(Cur) = c
-            End If
-            Dim have As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {Cur}
-            Using cmd = c.CreateCommand()
-                cmd.CommandText = "PRAGMA database_list"
-                Using r = cmd.ExecuteReader()
-                    While r.Read()
-                        have.Add(r.GetString(1))
-                    End While
-                End Using
-                For Each f In Directory.GetFiles(DataDir, "*.db")
-                    If have.Contains(Path.GetFileNameWithoutExtension(f)) Then Continue For
-                    cmd.CommandText = $"ATTACH DATABASE @f AS ""{Path.GetFileNameWithoutExtension(f)}"""
-                    cmd.Parameters.Clear() : cmd.Parameters.AddWithValue("@f", f)
-                    cmd.ExecuteNonQuery()
-                Next
-            End Using
-            Return c
-        End Function
-
-        Sub Close()
-            For Each c In Conns.Values
-                c.Dispose()
-            Next
-            Conns.Clear()
-        End Sub
-    End Class
 End Module
+
+' ---- per-connection state: current database, one SQLite connection per database used ----
+Class Session
+    Public LoginDb As String = "", Cur As String = "", Size As Integer = 4096
+    ReadOnly Conns As New Dictionary(Of String, SqliteConnection)(StringComparer.OrdinalIgnoreCase)
+    Shared ReadOnly CmdRx As New Regex("(?im)(?<=^|;)[ \t]*(?<c>USE|CREATE[ \t]+DATABASE)[ \t]+(?:\[(?<n>(?:[^\]]|\]\])*)\]|(?<n>\w+))[ \t]*;?")
+    Shared ReadOnly Rx As New Regex("(?i)(?<st>(?m:^)[ \t]*(?=(?:INSERT|UPDATE|DELETE|CREATE|DROP|ALTER)\b))|(?<c>--[^\n]*)|(?<eq>=\s*'(?<d>-?\d+)')|(?:(?<!\w)N)?(?<s>'(?:[^']|'')*')|\[(?<b>(?:[^\]]|\]\])*)\](?<dd>\.\.)?|(?<w>\w+)\.\.|(?<nl>WITH\s*\(\s*NOLOCK\s*\))|\+")
+
+    ' Answers one TDS message.
+    Sub Answer(typ As Integer, d As Byte(), w As BinaryWriter)
+        Select Case typ
+            Case 18 ' PRELOGIN: VERSION 15.0, ENCRYPTION = NOT_SUP
+                w.Write(New Byte() {0, 0, 11, 0, 6, 1, 0, 17, 0, 1, &HFF, 15, 0, 7, &HD0, 0, 0, 2})
+            Case 16 ' LOGIN7: any login; its database becomes the current one
+                Size = Math.Max(512, Math.Min(32767, BitConverter.ToInt32(d, 8)))
+                Dim db = Encoding.Unicode.GetString(d, BitConverter.ToUInt16(d, 68), BitConverter.ToUInt16(d, 70) * 2)
+                Dim f = If(db = "", "", DbFile(db))
+                If f Is Nothing Then
+                    ErrTok(w, $"Cannot open database ""{db}"" requested by the login. The login failed.", 4060)
+                    Done(w, 2, 0, 0)
+                Else
+                    LoginDb = Path.GetFileNameWithoutExtension(f) : Cur = LoginDb
+                    Env(w, 1, Cur, "master")
+                    Tok(w, &HE3, Sub(b) b.Write({7, 5, &H9, &H4, &HD0, &H0, &H34, 0}))
+                    Tok(w, &HAD, Sub(b)
+                                     b.Write(CByte(1)) : b.Write(New Byte() {&H74, 0, 0, 4})
+                                     BVar(b, "Microsoft SQL Server") : b.Write(New Byte() {15, 0, 7, &HD0})
+                                 End Sub)
+                    Env(w, 4, Size.ToString(), "4096")
+                    Done(w, 0, 0, 0)
+                End If
+            Case 1 ' SQLBatch: ALL_HEADERS, then the text
+                Dim h = BitConverter.ToInt32(d, 0)
+                Run(Encoding.Unicode.GetString(d, h, d.Length - h), Nothing, w)
+            Case 3 ' RPC: sp_executesql @stmt, @params, @p1...
+                Dim p = BitConverter.ToInt32(d, 0), nl = BitConverter.ToUInt16(d, p)
+                Dim name = If(nl = &HFFFF, If(BitConverter.ToUInt16(d, p + 2) = 10, "sp_executesql", "?"), Encoding.Unicode.GetString(d, p + 2, nl * 2))
+                p += If(nl = &HFFFF, 6, 4 + nl * 2) ' name or ProcID, option flags
+                Dim vals As New List(Of KeyValuePair(Of String, Object))
+                Try
+                    While p < d.Length
+                        Dim pn = Encoding.Unicode.GetString(d, p + 1, d(p) * 2)
+                        p += d(p) * 2 + 2 ' name, status flags
+                        vals.Add(New KeyValuePair(Of String, Object)(pn, ReadValue(d, p)))
+                    End While
+                    If Not name.EndsWith("sp_executesql", StringComparison.OrdinalIgnoreCase) Then Throw New Exception($"Could not find stored procedure '{name}'.")
+                    Run(CStr(vals(0).Value), vals.Skip(2).ToList(), w)
+                Catch ex As Exception
+                    ErrTok(w, ex.Message) : Done(w, 2, 0, 0)
+                End Try
+            Case 6 ' ATTENTION
+                Done(w, &H20, 0, 0)
+            Case Else
+                Done(w, 0, 0, 0)
+        End Select
+    End Sub
+
+    ' Runs one batch, writes its tokens and the final DONE; returns the error message or Nothing.
+    Function Run(sql As String, pars As List(Of KeyValuePair(Of String, Object)), w As BinaryWriter) As String
+        Dim changes = -1L
+        Try
+            Dim pos = 0
+            For Each m As Match In CmdRx.Matches(sql)
+                Exec(sql.Substring(pos, m.Index - pos), pars, w, changes)
+                pos = m.Index + m.Length
+                Dim n = m.Groups("n").Value.Replace("]]", "]"), f = DbFile(n)
+                If m.Groups("c").Value.StartsWith("U", StringComparison.OrdinalIgnoreCase) Then
+                    If f Is Nothing Then Throw New Exception($"Database '{n}' does not exist. Make sure that the name is entered correctly.")
+                    Env(w, 1, Path.GetFileNameWithoutExtension(f), Cur)
+                    Cur = Path.GetFileNameWithoutExtension(f)
+                Else
+                    If f IsNot Nothing Then Throw New Exception($"Database '{n}' already exists. Choose a different database name.")
+                    File.Create(Path.Combine(DataDir, n & ".db")).Dispose()
+                End If
+            Next
+            Exec(sql.Substring(pos), pars, w, changes)
+            Done(w, If(changes >= 0, &H10, 0), &HC5, changes)
+            Return Nothing
+        Catch ex As Exception
+            ErrTok(w, ex.Message)
+            Done(w, If(changes >= 0, &H12, 2), 0, changes)
+            Return ex.Message
+        End Try
+    End Function
+
+    Sub Exec(sql As String, pars As List(Of KeyValuePair(Of String, Object)), w As BinaryWriter, ByRef changes As Long)
+        If sql.Trim() = "" Then Return
+        Using cmd = Conn().CreateCommand()
+            cmd.CommandText = Rx.Replace(sql, AddressOf Rewrite)
+            If pars IsNot Nothing Then
+                For Each p In pars
+                    cmd.Parameters.AddWithValue(p.Key, p.Value)
+                Next
+            End If
+            Using r = cmd.ExecuteReader()
+                Do
+                    If r.FieldCount > 0 Then SendTable(r, w)
+                Loop While r.NextResult()
+                If r.RecordsAffected >= 0 Then changes = Math.Max(changes, 0) + r.RecordsAffected
+            End Using
+        End Using
+    End Sub
+
+    ' T-SQL -> SQLite, token by token (string literals and comments left alone)
+    Function Rewrite(m As Match) As String
+        If m.Groups("st").Success Then Return ";" & m.Value ' a new statement on its own line
+        If m.Groups("c").Success Then Return m.Value
+        If m.Groups("eq").Success Then Return "=" & m.Groups("d").Value
+        If m.Groups("s").Success Then Return m.Groups("s").Value
+        If m.Groups("nl").Success Then Return ""
+        If m.Groups("w").Success Then Return Schema(m.Groups("w").Value)
+        If m.Groups("b").Success Then
+            Dim n = m.Groups("b").Value.Replace("]]", "]")
+            Return If(m.Groups("dd").Success, Schema(n), """" & n.Replace("""", """""") & """")
+        End If
+        Return "||"
+    End Function
+
+    Function Schema(db As String) As String
+        Return If(db.Equals(Cur, StringComparison.OrdinalIgnoreCase), "main.", """" & db & """.")
+    End Function
+
+    ' The SQLite connection of the current database, with every other database attached.
+    Function Conn() As SqliteConnection
+        Dim c As SqliteConnection = Nothing
+        If Not Conns.TryGetValue(Cur, c) Then
+            c = New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = If(Cur = "", ":memory:", DbFile(Cur)), .Pooling = False}.ToString())
+            c.Open()
+            c.CreateFunction(Of Object, Object)("MONTH", Function(x) DatePart(x, False), True)
+            c.CreateFunction(Of Object, Object)("YEAR", Function(x) DatePart(x, True), True)
+            c.CreateFunction(Of Object, Object)("LEN", Function(x) If(Nul(x), Nothing, CObj(Str(x).TrimEnd(" "c).Length)), True)
+            c.CreateFunction(Of Object, Object)("UPPER", Function(x) If(Nul(x), Nothing, CObj(Str(x).ToUpperInvariant().Replace(ChrW(&H131), "I"c))), True)
+            Conns(Cur) = c
+        End If
+        Dim have As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {Cur}
+        Using cmd = c.CreateCommand()
+            cmd.CommandText = "PRAGMA database_list"
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    have.Add(r.GetString(1))
+                End While
+            End Using
+            For Each f In Directory.GetFiles(DataDir, "*.db")
+                If have.Contains(Path.GetFileNameWithoutExtension(f)) Then Continue For
+                cmd.CommandText = $"ATTACH DATABASE @f AS ""{Path.GetFileNameWithoutExtension(f)}"""
+                cmd.Parameters.Clear() : cmd.Parameters.AddWithValue("@f", f)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Return c
+    End Function
+
+    Sub Close()
+        For Each c In Conns.Values
+            c.Dispose()
+        Next
+        Conns.Clear()
+    End Sub
+End Class
