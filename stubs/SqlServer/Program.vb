@@ -84,42 +84,20 @@ Module Program
         Loop Until last
     End Sub
 
-    ' One RPC parameter value (TYPE_INFO + data) as a .NET value for SQLite.
+    ' One RPC parameter value (TYPE_INFO + data): int (INTN) or nvarchar, the types the program sends.
     Function ReadValue(d As Byte(), ByRef p As Integer) As Object
         Dim t = d(p) : p += 1
-        Select Case t
-            Case &H26, &H68, &H6D, &H6F ' INTN, BITN, FLTN, DATETIMN
-                Dim n = d(p + 1), st = p + 2
-                p += 2 + n
-                If n = 0 Then Return DBNull.Value
-                Select Case t
-                    Case &H26 : Return If(n = 1, d(st), If(n = 2, BitConverter.ToInt16(d, st), If(n = 4, BitConverter.ToInt32(d, st), BitConverter.ToInt64(d, st))))
-                    Case &H68 : Return CLng(d(st))
-                    Case &H6D : Return If(n = 4, BitConverter.ToSingle(d, st), BitConverter.ToDouble(d, st))
-                End Select
-                Dim dt = New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(d, st)).AddMilliseconds(BitConverter.ToUInt32(d, st + 4) * 10 / 3)
-                Return dt.ToString(If(dt.TimeOfDay.Ticks = 0, "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss"))
-            Case &HE7, &HEF, &HA7, &HAF, &H63, &H23 ' NVARCHAR, NCHAR, VARCHAR, CHAR, NTEXT, TEXT
-                Dim enc = If(t = &HA7 OrElse t = &HAF OrElse t = &H23, Encoding.Latin1, Encoding.Unicode), n As Long
-                If t = &H63 OrElse t = &H23 Then
-                    n = BitConverter.ToInt32(d, p + 9) : p += 13
-                ElseIf BitConverter.ToUInt16(d, p) <> &HFFFF Then
-                    n = BitConverter.ToUInt16(d, p + 7) : p += 9
-                    If n = &HFFFF Then n = -1
-                Else ' (max): PLP chunks
-                    n = BitConverter.ToInt64(d, p + 7) : p += 15
-                    If n = -1 Then Return DBNull.Value
-                    Dim ms As New MemoryStream, k = BitConverter.ToInt32(d, p)
-                    While k > 0
-                        ms.Write(d, p + 4, k) : p += 4 + k : k = BitConverter.ToInt32(d, p)
-                    End While
-                    p += 4
-                    Return enc.GetString(ms.ToArray())
-                End If
-                If n = -1 Then Return DBNull.Value
-                p += n
-                Return enc.GetString(d, p - n, n)
-        End Select
+        If t = &H26 Then
+            Dim n = d(p + 1), st = p + 2
+            p += 2 + n
+            If n = 0 Then Return DBNull.Value
+            Return If(n = 8, BitConverter.ToInt64(d, st), BitConverter.ToInt32(d, st))
+        ElseIf t = &HE7 Then ' max length, collation, length, text
+            Dim n = BitConverter.ToUInt16(d, p + 7) : p += 9
+            If n = &HFFFF Then Return DBNull.Value
+            p += n
+            Return Encoding.Unicode.GetString(d, p - n, n)
+        End If
         Throw New Exception($"Parameter type 0x{t:X2} is not supported.")
     End Function
 
