@@ -16,18 +16,27 @@ Public Class FrmSeviyeTests
         Return frm
     End Function
 
-    ''' <summary>Runs eylem while a timer hands each modal form that opens, once, to cevap.</summary>
+    ''' <summary>Runs eylem while a timer hands each modal form that opens, once, to cevap; a failing
+    ''' cevap closes the form and fails the test.</summary>
     Private Shared Sub Modal(eylem As Action, cevap As Action(Of Form))
-        Dim Gorulen As New HashSet(Of Form)
+        Dim Gorulen As New HashSet(Of Form), Hata As Exception = Nothing
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form).ToList()
-                                   If f.Modal AndAlso f.Visible AndAlso Gorulen.Add(f) Then cevap(f)
+                                   If f.Modal AndAlso f.Visible AndAlso Gorulen.Add(f) Then
+                                       Try
+                                           cevap(f)
+                                       Catch ex As Exception
+                                           Hata = If(Hata, ex)
+                                           f.Close()
+                                       End Try
+                                   End If
                                Next
                            End Sub
         t.Start()
         eylem()
         t.Stop()
+        If Hata IsNot Nothing Then Throw Hata
     End Sub
 
     ''' <summary>Answers every message box with yanit; gives "caption: text" of each.</summary>
@@ -121,6 +130,7 @@ Public Class FrmSeviyeTests
     <Fact>
     Public Sub SeviyeListesi_SecilenSeviyeyiKutuyaYazar()
         Using frm = Ac(sirket:="SIRKET01")
+            Dim Kapandi = False
             Dim Sec = Sub(sira As Integer, ad As String, e As EventArgs)
                           Modal(Sub() frm.txtSeviyeNo.Controls.OfType(Of Button)().First().PerformClick(),
                                 Sub(f)
@@ -129,15 +139,16 @@ Public Class FrmSeviyeTests
                                                  String.Join(",", Enumerable.Range(0, Izgara(g).Rows.Count).Select(Function(i) Satir(g, i, "KULSEVNO", "KULSEVACIKLAMA"))))
                                     DirectCast(g.MainView, Views.Grid.GridView).FocusedRowHandle = sira
                                     Olay(g, ad, e)
+                                    Kapandi = Not f.Visible
+                                    If f.Visible Then f.Close()
                                 End Sub)
                       End Sub
             Sec(2, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-            Assert.Equal("2", frm.txtSeviyeNo.Text)
+            Assert.Equal("2 True", frm.txtSeviyeNo.Text & " " & Kapandi)
             Sec(3, "OnDoubleClick", EventArgs.Empty)
-            Assert.Equal("3", frm.txtSeviyeNo.Text)
+            Assert.Equal("3 True", frm.txtSeviyeNo.Text & " " & Kapandi)
             Sec(1, "OnKeyDown", New KeyEventArgs(Keys.Escape))
-            Assert.Equal("3", frm.txtSeviyeNo.Text)
-            Assert.Equal(1, Application.OpenForms.Count)
+            Assert.Equal("3 True", frm.txtSeviyeNo.Text & " " & Kapandi)
         End Using
     End Sub
 
@@ -160,7 +171,7 @@ Public Class FrmSeviyeTests
     <Fact>
     Public Sub IzgaraSatiri_CiftTiklaninca_SaydigiFisleriListeler()
         Using frm = Ac(sirket:="SIRKET01")
-            Dim v = frm.GridView1
+            Dim v = frm.GridView1, Toplam = 0
             For sira = 0 To Izgara(frm.GridControl1).Rows.Count - 1
                 v.FocusedRowHandle = sira
                 Dim Liste As DataTable = Nothing
@@ -170,11 +181,13 @@ Public Class FrmSeviyeTests
                           f.Close()
                       End Sub)
                 Assert.Equal(CInt(v.GetFocusedRowCellValue("SAYI")), Liste.Rows.Count)
+                Toplam += Liste.Rows.Count
                 For Each r As DataRow In Liste.Rows
                     Assert.Equal(v.GetFocusedRowCellValue("AY") & "-" & v.GetFocusedRowCellValue("YIL") & "-" & v.GetFocusedRowCellValue("SEVNO"),
                                  CDate(r(1)).Month & "-" & CDate(r(1)).Year & "-" & r(2))
                 Next
             Next
+            Assert.Equal(20, Toplam)
         End Using
     End Sub
 
@@ -207,7 +220,7 @@ Public Class FrmSeviyeTests
             Hazirla(frm, New Date(2026, 5, 1), "2", "Çek/Senet Fişi", "İrsaliye")
             Dim m = Mesajlar(frm)
             Assert.Equal(2, m.Count)
-            Assert.DoesNotContain("Başarıyla", m(1))
+            Assert.Matches("^" & ApplicationName & ": .*syntax error", m(1))
             Assert.Equal("2,2", Seviyeler("CSNFIS", "CSNFIS"))
         End Using
     End Sub
