@@ -156,8 +156,10 @@ Public Class FrmSeviye
             ' so changing CommandText is enough for the next Fill.
             CMD.CommandText = "select KULKOD,KULADI from " & MasterName & "..TKULDETAY WITH(NOLOCK)"
             da.Fill(DtKullanicilar)
+            If Baglan.State = ConnectionState.Open Then Baglan.Close()
             Liste()
         Catch ex As Exception
+            Msg.Hata(ex)
         End Try
     End Sub
     Public Sub Liste()
@@ -214,6 +216,7 @@ Public Class FrmSeviye
             If Baglan.State = ConnectionState.Open Then Baglan.Close()
 
         Catch ex As Exception
+            Msg.Hata(ex)
         End Try
     End Sub
 
@@ -367,21 +370,24 @@ Public Class FrmSeviye
 
             Dim CMD As New SqlCommand
             CMD.Connection = Baglan
-            ' Each checked type runs its own UPDATE on the same open connection. There is no
-            ' transaction, so if a later one throws, the earlier ones stay applied and Msg.Hata
-            ' reports the error.
+            ' Each checked type runs its own UPDATE on the same open connection, all in one
+            ' transaction: if a later one throws, closing the connection rolls the earlier ones
+            ' back and Msg.Hata reports the error.
+            CMD.Transaction = Baglan.BeginTransaction()
             For i As Integer = 0 To chkFisList.Items.Count - 1
                 If chkFisList.GetItemChecked(i) = True Then
                     CMD.CommandText = SeviyeDegistir(chkFisList.GetItemValue(i), Ay, Yil, Seviye)
                     CMD.ExecuteNonQuery()
                 End If
             Next
+            CMD.Transaction.Commit()
             If Baglan.State = ConnectionState.Open Then Baglan.Close()
             ' Reloads the grid so the new levels show for the selected company.
             Liste()
             Msg.Mesaj("Seviye Değiştirme İşlemi Başarıyla Tamamlandı ...", False)
 
         Catch ex As Exception
+            If Baglan.State = ConnectionState.Open Then Baglan.Close()
             Msg.Hata(ex)
         End Try
     End Sub

@@ -211,7 +211,7 @@ Public Class FrmSeviyeTests
     End Sub
 
     <Fact>
-    Public Sub Degistir_TablosuOlmayanModulde_HataGosterirOncekilerKalir()
+    Public Sub Degistir_TablosuOlmayanModulde_HataGosterirHicbiriniDegistirmez()
         Deger("UPDATE ZALSAMASTER..CONFIG SET MdlIrsaliye=1")
         Islemler.VeritabaniBaglan(Sunucu.Baglanti, "ZALSAMASTER")
         Using frm = Ac(sirket:="SIRKET02")
@@ -221,7 +221,7 @@ Public Class FrmSeviyeTests
             Dim m = Mesajlar(frm)
             Assert.Equal(2, m.Count)
             Assert.Matches("^" & ApplicationName & ": .*syntax error", m(1))
-            Assert.Equal("2,2", Seviyeler("CSNFIS", "CSNFIS"))
+            Assert.Equal("0,1", Seviyeler("CSNFIS", "CSNFIS"))
         End Using
     End Sub
 End Class

@@ -253,6 +253,18 @@ Class Session
                 Catch ex As Exception
                     ErrTok(w, ex.Message) : Done(w, 2, 0, 0)
                 End Try
+            Case 14 ' Transaction manager request: ALL_HEADERS, then 5 = begin, 7 = commit, 8 = rollback
+                Dim t = BitConverter.ToUInt16(d, BitConverter.ToInt32(d, 0))
+                Try
+                    Using cmd = Conn().CreateCommand()
+                        cmd.CommandText = If(t = 5, "BEGIN", If(t = 7, "COMMIT", "ROLLBACK"))
+                        cmd.ExecuteNonQuery()
+                    End Using
+                    Tok(w, &HE3, Sub(b) b.Write(If(t = 5, New Byte() {8, 8, 1, 0, 0, 0, 0, 0, 0, 0, 0}, New Byte() {CByte(t + 2), 0, 0})))
+                    Done(w, 0, 0, 0)
+                Catch ex As Exception
+                    ErrTok(w, ex.Message) : Done(w, 2, 0, 0)
+                End Try
             Case 6 ' ATTENTION
                 Done(w, &H20, 0, 0)
             Case Else
