@@ -243,7 +243,7 @@ Public Class FrmSeviye
         End Try
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmSeviye_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub grpFisler_CustomButtonClick(sender As Object, e As DevExpress.XtraBars.Docking2010.BaseButtonEventArgs) Handles grpFisler.CustomButtonClick
