@@ -321,14 +321,12 @@ Public Class FrmSeviye
             ' Negative handles are not data rows, for example the auto filter row shown in this
             ' view.
             If GridView1.FocusedRowHandle < 0 Then Exit Sub
-            Dim MdlName As Integer = CType(GridView1.GetFocusedRowCellValue("MODUL").ToString.Trim, Integer)
+            Dim Modul As Integer = CType(GridView1.GetFocusedRowCellValue("MODUL").ToString.Trim, Integer)
             Dim Ay As Integer = CType(GridView1.GetFocusedRowCellValue("AY").ToString.Trim, Integer)
             Dim Yil As Integer = CType(GridView1.GetFocusedRowCellValue("YIL").ToString.Trim, Integer)
             Dim Seviye As Integer = CType(GridView1.GetFocusedRowCellValue("SEVNO").ToString.Trim, Integer)
-            ' This local f shadows the field f, so the level picker's form reference is left
-            ' alone.
-            Dim f As New FrmFisList(MdlName, txtSirket.SelectedItem.ToString, Ay, Yil, Seviye)
-            f.ShowDialog()
+            Dim Frm As New FrmFisList(Modul, txtSirket.SelectedItem.ToString, Ay, Yil, Seviye)
+            Frm.ShowDialog()
         Catch ex As Exception
             Msg.Hata(ex)
         End Try
