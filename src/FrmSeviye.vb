@@ -270,7 +270,7 @@ Public Class FrmSeviye
             f.MaximizeBox = False
             f.MinimizeBox = False
             f.Text = "Seviye Listesi"
-            f.Size = New Point(300, 550)
+            f.Size = New Size(300, 550)
             Dim grid As New DevExpress.XtraGrid.GridControl()
             Dim view As New DevExpress.XtraGrid.Views.Grid.GridView()
             grid.MainView = view
